@@ -9,8 +9,8 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Only a to z are rejected. Digits, punctuation and other characters pass, and empty text
-    ''' returns True.
+    ''' Characters above underscore (ASCII 95), a to z among them, are rejected. Empty text returns
+    ''' True.
     ''' </summary>
     Private Function IsCodeAData() As Boolean
 
@@ -22,8 +22,8 @@ Public Class Form1
 
         CH = txtData.Text
         For iPtr = 1 To CH.Length
-            chVal = Asc(Mid(CH, iPtr, 1))
-            If chVal >= 97 AndAlso chVal <= 122 Then 'lowe case character
+            chVal = AscW(Mid(CH, iPtr, 1))
+            If chVal > 95 Then 'lower case character, or another one Code A lacks
                 Return False
             End If
         Next
@@ -88,7 +88,9 @@ Public Class Form1
 
             .SetData(txtData.Text)
 
+            Dim oldImage As System.Drawing.Image = pic1.Image
             pic1.Image = ctrl.getImage
+            If oldImage IsNot Nothing Then oldImage.Dispose()
 
         End With
 

@@ -7,8 +7,9 @@ Imports System.Data
 #End Region
 
 ''' <summary>
-''' Draws a Code 128 symbol into a new Bitmap, one pixel column per module, in the order start,
-''' data, check, stop. Patterns and values come from the embedded Code128.xml table.
+''' Draws a Code 128 symbol into a new Bitmap, XDimension pixel columns (one by default) per
+''' module, in the order start, data, check, stop. Patterns and values come from the embedded
+''' Code128.xml table.
 ''' </summary>
 Public Class clsBarcode128
     Implements IDisposable
@@ -48,7 +49,7 @@ Public Class clsBarcode128
     Private Function getSymbolLength() As Decimal
 
 
-        Const BAR_WIDTH As Integer = 1
+        Dim BAR_WIDTH As Integer = m_XDimension
 
         Dim ret As Decimal = 0
 
@@ -171,7 +172,9 @@ Public Class clsBarcode128
         If ds Is Nothing Then
             'Load DataSet from XML file if this has not been done earlier
             ds = New DataSet
-            ds.ReadXml(Me.GetResource("Code128.xml"))
+            Using xml As System.IO.Stream = Me.GetResource("Code128.xml")
+                ds.ReadXml(xml)
+            End Using
         End If
 
 
@@ -562,11 +565,11 @@ Public Class clsBarcode128
     ''' <remarks>Each bar is always this.XDimension wide</remarks>
     Private Sub moveNextRect(ByRef Rect As Rectangle)
 
-        ' Advances exactly one pixel, the same as the one-pixel rect width, so modules touch with
-        ' no gap or overlap.
+        ' Advances XDimension pixels, the same as the rect width, so modules touch with no gap or
+        ' overlap.
         Dim P As Point
         P = Rect.Location
-        P.X += 1
+        P.X += m_XDimension
         Rect.Location = P
 
     End Sub
@@ -598,6 +601,8 @@ Public Class clsBarcode128
         Dim s As String = System.Text.Encoding.ASCII.GetString(m_Data)
         Dim f As Font = New Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Pixel)
         g.DrawString(s, f, System.Drawing.Brushes.Black, rect, sf)
+        f.Dispose()
+        sf.Dispose()
 
     End Sub
 
@@ -755,7 +760,7 @@ Public Class clsBarcode128
         g.Clear(Color.White)
 
         'Define bar rectangle
-        Dim rect As Rectangle = New Rectangle(m_LeftMargin, m_TopMargin, BAR_WIDTH, h - m_TopMargin - m_BottomMargin)
+        Dim rect As Rectangle = New Rectangle(m_LeftMargin, m_TopMargin, m_XDimension, h - m_TopMargin - m_BottomMargin)
 
         'Define text string
         Dim rectext As RectangleF = New RectangleF(0, h - m_BottomMargin + 3, w, 6)

@@ -35,7 +35,7 @@ Public Class myBytes
         ReDim m_Bytes(0 To m_Size - 1)
 
         'copy the old value, backup
-        vOldBytesCopy.CopyTo(m_Bytes, 0)
+        Array.Copy(vOldBytesCopy, m_Bytes, vNewPos)
 
         'add new bytes
         'convert into asci character
@@ -87,7 +87,7 @@ Public Class myBytes
         ReDim m_Bytes(0 To m_Size - 1)
 
         'copy the old value, backup
-        vOldBytesCopy.CopyTo(m_Bytes, 0)
+        Array.Copy(vOldBytesCopy, m_Bytes, vNewPos)
 
         'add new bytes
         For vIdx = 0 To bb.Length - 1
@@ -115,11 +115,13 @@ Public Class myBytes
         End Get
         Set(ByVal Value As Byte())
             m_Bytes = Value
+            m_Size = Value.Length
         End Set
     End Property
 
     ''' <summary>
-    ''' Number of bytes added. Before any add this is 0, while getBytes still has one element.
+    ''' Number of bytes added, or of an array assigned to getBytes. Before either this is 0, while
+    ''' getBytes still has one element.
     ''' </summary>
     Public ReadOnly Property Length() As Long
         Get

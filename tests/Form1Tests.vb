@@ -165,12 +165,20 @@ Public Class Form1Tests
                          setData(c)
                          Return Bars(CType(c.getImage, Bitmap))
                      End Function
+        ' An empty first add, and an array assigned through getBytes, must leave later adds whole.
         Dim m As New myBytes
+        m.add(New Byte() {})
         m.add("It")
         m.add(CByte(39))
         m.add(New Byte() {115, 32, 52, 33})
         Assert.Equal(ItsFourB, barsOf(Sub(c) c.SetData("It's 4!")))
         Assert.Equal(ItsFourB, barsOf(Sub(c) c.SetData(System.Text.Encoding.ASCII.GetBytes("It's 4!"))))
         Assert.Equal(ItsFourB, barsOf(Sub(c) c.SetData(m)))
+        Dim n As New myBytes
+        n.add("")
+        n.getBytes = System.Text.Encoding.ASCII.GetBytes("It's")
+        n.add(" 4!")
+        Assert.Equal(7, n.Length)
+        Assert.Equal(ItsFourB, barsOf(Sub(c) c.SetData(n)))
     End Sub
 End Class
