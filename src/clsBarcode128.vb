@@ -616,9 +616,6 @@ Public Class clsBarcode128
     ''' </summary>
     ''' <remarks></remarks>
 
-    'Width of a bar in units
-    Private Const BAR_WIDTH As Integer = 1
-
     ''' <summary>
     ''' ================================================================================
     ''' Generic barcode 128 start code definitions
