@@ -234,7 +234,7 @@ Public Class clsBarcode128
             ' DataTable string comparison ignores case by default, so a letter can match both its
             ' upper- and lower-case rows. This exact comparison picks the matching row; otherwise
             ' the second row is used.
-            If CObj(ch) = dr(0)(Code.ToString) Then
+            If ch = dr(0)(Code.ToString) Then
                 Return CStr(dr(0)(FieldName))
             Else
                 Return CStr(dr(1)(FieldName))
@@ -416,7 +416,6 @@ Public Class clsBarcode128
         Dim LastNumber As String
         Dim iPtr, _CodeValue, CheckChar As Integer
         Dim bLastCodeB As Boolean
-        Dim ds As New DataSet
 
         Select Case m_StartCode
 
