@@ -41,15 +41,13 @@ Public Class clsBarcode128
     ''' ===================================================================
     ''' Function returns the length of the generated barcode symbol
     ''' in units. One unit is the width of a single bar defined by XDimension.
-    ''' Values is double because the length of the symbol format is in decimal multiples of BAR_WIDTH
+    ''' Values is double because the length of the symbol format is in decimal multiples of XDimension
     ''' ===================================================================
     ''' </summary>
     ''' <returns>Symbol length</returns>
     ''' <remarks>Used to calculate the image size</remarks>
     Private Function getSymbolLength() As Decimal
 
-
-        Dim BAR_WIDTH As Integer = m_XDimension
 
         Dim ret As Decimal = 0
 
@@ -61,7 +59,7 @@ Public Class clsBarcode128
 
                 'Length = length of (11 x number of valued data symbols + 35) x bar width
                 ret = 11 * m_Data.Length + 35
-                ret *= BAR_WIDTH
+                ret *= m_XDimension
 
             Case enum_StartCode.CodeC
 
@@ -70,13 +68,13 @@ Public Class clsBarcode128
 
                     'Length = length of (11 x (number of valued data symbols/2 + 2)+ 35) x bar width
                     ret = ((m_Data.Length / 2) * 11 + 35)
-                    ret *= BAR_WIDTH
+                    ret *= m_XDimension
 
                 Else
 
                     'Length = length of (11 x ((number of valued data symbols-1)/2 +2)+35) x bar width
                     ret = (((m_Data.Length - 1) / 2 + 2) * 11 + 35)
-                    ret *= BAR_WIDTH
+                    ret *= m_XDimension
 
                 End If
 
