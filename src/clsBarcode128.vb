@@ -331,11 +331,11 @@ Public Class clsBarcode128
 
             Case enum_StartCode.CodeC
 
-                Dim Calculate As String
+                Dim Digits As String
 
                 ' Digit pairs are looked up as two-character keys, such as "07", in the CodeC
                 ' column.
-                Calculate = System.Text.Encoding.ASCII.GetString(m_Data)
+                Digits = System.Text.Encoding.ASCII.GetString(m_Data)
 
                 '=======================================================================================
                 ' Specification: " The last digit is encoded in Code B "
@@ -346,26 +346,26 @@ Public Class clsBarcode128
                 ' An odd count sets the last digit aside. "12345" prints the pairs "12" and "34",
                 ' then the switch to Code B, then "5" in Code B. This matches the odd branch of
                 ' getSymbolLength.
-                If Calculate.Length Mod 2 = 0 Then
+                If Digits.Length Mod 2 = 0 Then
                     bLastCodeB = False
                 Else
                     bLastCodeB = True
-                    strLastNumber = Mid(Calculate, Calculate.Length)
-                    Calculate = Left$(Calculate, Calculate.Length - 1)
+                    strLastNumber = Mid(Digits, Digits.Length)
+                    Digits = Left$(Digits, Digits.Length - 1)
                 End If
 
-                While Calculate.Length > 0
+                While Digits.Length > 0
 
                     ' Get the pattern for the first digit pair
-                    patt = getCharValue(Left$(Calculate, 2), "pattern")
+                    patt = getCharValue(Left$(Digits, 2), "pattern")
 
                     'Print the pattern
                     Me.printPattern(g, rect, patt)
 
-                    If Calculate.Length > 2 Then
-                        Calculate = Mid(Calculate, 3)
+                    If Digits.Length > 2 Then
+                        Digits = Mid(Digits, 3)
                     Else
-                        Calculate = ""
+                        Digits = ""
                     End If
 
                 End While
@@ -409,7 +409,7 @@ Public Class clsBarcode128
         ' 1, taken mod 103, so the result is 0 to 102. Code C "1234" gives 105 + 12 * 1 + 34 * 2 =
         ' 185, and 185 mod 103 = 82.
         Dim ch As String
-        Dim patt, Calculate As String
+        Dim patt, Digits As String
         Dim CheckValue As Long
         Dim LastNumber As String
         Dim iPtr, _CodeValue, CheckChar As Integer
@@ -464,33 +464,33 @@ Public Class clsBarcode128
 
                 CheckValue = 105
 
-                Calculate = System.Text.Encoding.ASCII.GetString(m_Data)
+                Digits = System.Text.Encoding.ASCII.GetString(m_Data)
 
                 '=======================================================================================
                 ' The last digit is encoded in Code B "
 
-                If Calculate.Length Mod 2 = 0 Then
+                If Digits.Length Mod 2 = 0 Then
                     bLastCodeB = False
                 Else
                     bLastCodeB = True
-                    LastNumber = Mid(Calculate, Calculate.Length)
-                    Calculate = Left$(Calculate, Calculate.Length - 1)
+                    LastNumber = Mid(Digits, Digits.Length)
+                    Digits = Left$(Digits, Digits.Length - 1)
                 End If
 
-                While Calculate.Length > 0
+                While Digits.Length > 0
 
                     ' A Code C pair's value is the two-digit number itself, 0 to 99, so pairs need
                     ' no table lookup.
-                    _CodeValue = Integer.Parse(Left$(Calculate, 2))
+                    _CodeValue = Integer.Parse(Left$(Digits, 2))
 
                     ' CheckValue = Code Value * position in code
                     CheckValue += (_CodeValue * Position)
                     Position += 1
 
-                    If Calculate.Length > 2 Then
-                        Calculate = Mid(Calculate, 3)
+                    If Digits.Length > 2 Then
+                        Digits = Mid(Digits, 3)
                     Else
-                        Calculate = ""
+                        Digits = ""
                     End If
 
                 End While
