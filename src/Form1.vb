@@ -17,12 +17,12 @@ Public Class Form1
         'code A data has only Upper case alphabet
 
         Dim iPtr As Integer
-        Dim CH As String
+        Dim strData As String
         Dim chVal As Integer
 
-        CH = txtData.Text
-        For iPtr = 1 To CH.Length
-            chVal = AscW(Mid(CH, iPtr, 1))
+        strData = txtData.Text
+        For iPtr = 1 To strData.Length
+            chVal = AscW(Mid(strData, iPtr, 1))
             If chVal > 95 Then 'lower case character, or another one Code A lacks
                 Return False
             End If
@@ -38,13 +38,13 @@ Public Class Form1
         'code C data has only numeric data
 
         Dim iPtr As Integer
-        Dim CH As String
+        Dim strData As String
         Dim chVal As Integer
         Dim b As Boolean = True
 
-        CH = txtData.Text
-        For iPtr = 1 To CH.Length
-            chVal = Asc(Mid(CH, iPtr, 1))
+        strData = txtData.Text
+        For iPtr = 1 To strData.Length
+            chVal = Asc(Mid(strData, iPtr, 1))
             If chVal < 48 OrElse chVal > 57 Then
                 b = False
                 Exit For
